@@ -1382,6 +1382,7 @@ namespace Calbevio.F5E
             this.cbDimBacklight.Size = new System.Drawing.Size(15, 14);
             this.cbDimBacklight.TabIndex = 37;
             this.cbDimBacklight.UseVisualStyleBackColor = true;
+            this.cbDimBacklight.CheckedChanged += new System.EventHandler(this.cbDimBacklight_CheckedChanged);
             // 
             // cbWhenToAlarm
             // 
@@ -1416,6 +1417,7 @@ namespace Calbevio.F5E
             this.chkDewpointShowAtPressure.TabIndex = 22;
             this.chkDewpointShowAtPressure.Text = "Show at pressure";
             this.chkDewpointShowAtPressure.UseVisualStyleBackColor = true;
+            this.chkDewpointShowAtPressure.CheckedChanged += new System.EventHandler(this.chkDewpointShowAtPressure_CheckedChanged);
             // 
             // rbShowH2OAsDewpoint
             // 
@@ -1440,6 +1442,7 @@ namespace Calbevio.F5E
             this.rbShowH2OAsMGPERM3.TabIndex = 0;
             this.rbShowH2OAsMGPERM3.Text = "Show H‚ O as mg/m³";
             this.rbShowH2OAsMGPERM3.UseVisualStyleBackColor = true;
+            this.rbShowH2OAsMGPERM3.CheckedChanged += new System.EventHandler(this.rbShowH2OAsMGPERM3_CheckedChanged);
             // 
             // label8
             // 

@@ -181,7 +181,7 @@ Public Class FTDI232Driver
     ''' constructor
     ''' </summary>
     Public Sub New()
-        deviceHandles = New ArrayList()
+        If deviceHandles Is Nothing Then deviceHandles = New ArrayList()
     End Sub
 
     ''' <summary>
@@ -189,15 +189,15 @@ Public Class FTDI232Driver
     ''' </summary>
     Protected Overrides Sub Finalize()
 
-        ' deviceHandles is shared by every instance, so this loop closes every handle that any
-        ' instance still lists, not only this instance's own handle.
-        While (deviceHandles.Count > 0)
+        ' deviceHandles is shared by every instance, so only this instance's own handle is
+        ' closed here.
+        If IsOpen Then
             ' This stops only this instance's read thread. When no thread is running it returns
             ' False and does nothing.
             SetReadThread(False, 0)
-            FT_Close(CType(deviceHandles(0), UInteger))
-            deviceHandles.RemoveAt(0)
-        End While
+            FT_Close(devHandle)
+            deviceHandles.Remove(devHandle)
+        End If
 
     End Sub
 
@@ -345,8 +345,7 @@ Public Class FTDI232Driver
     ''' </summary>
     Public ReadOnly Property IsOpen() As Boolean
         Get
-            ' This is true only between a successful Open and Close. Because the list is shared,
-            ' another instance's finalizer emptying it also makes this false.
+            ' This is true only between a successful Open and Close.
             Return deviceHandles.Contains(devHandle)
         End Get
     End Property
@@ -405,6 +404,25 @@ Public Class FTDI232Driver
 
 #Region "Session Management"
     ' single device control functions -----------------------------------------------------------------
+
+    ''' <summary>
+    ''' Asks the driver for the number of attached devices and keeps it for DeviceInfo
+    ''' </summary>
+    Public Shared ReadOnly Property NumDevices() As UInteger
+        Get
+            Dim count As UInteger() = New UInteger(0) {}
+            Dim pinned As GCHandle = GCHandle.Alloc(count, GCHandleType.Pinned)
+            Try
+                If FT_ListDevices(pinned.AddrOfPinnedObject(), IntPtr.Zero, FT_LIST_NUMBER_ONLY) <> FT_STATUS.FT_OK Then
+                    count(0) = 0
+                End If
+            Finally
+                pinned.Free()
+            End Try
+            numDevs = CShort(count(0))
+            Return count(0)
+        End Get
+    End Property
 
     ''' <summary>
     ''' Start up and get device info for a device <see>DEVICE_INFO</see>
