@@ -466,7 +466,7 @@ Public Class FTDI232Driver
             'remove the null character(s) used to terminate strings
             Dim nullPos As Integer = devName.IndexOf(My.Resources.NULL_CHAR, 0)
             devName = str.GetString(byteArray, 0, nullPos)
-            devName.TrimEnd()
+            devName = devName.TrimEnd()
         Finally
             pinned.Free()
         End Try
@@ -1032,10 +1032,13 @@ Public Class FTDI232Driver
                 Thread.Sleep(50)
                 ' This pairs with readingSerialPort in ReadString and ReadBytes. Each side raises
                 ' its own flag and then waits for the other side's flag to drop before it touches
-                ' the port, circBuffer or the pointers.
+                ' the port, circBuffer or the pointers. This thread lowers its flag while it
+                ' waits, so a read function that is waiting too goes first.
                 readThreadBusy = True
                 While readingSerialPort = True
+                    readThreadBusy = False
                     Thread.Sleep(10)
+                    readThreadBusy = True
                 End While
                 ' GetNumInBytes, through GetStatus, and the FT_Read below both set lastError from
                 ' this thread. IsError and GetLastResult on the caller's side can therefore report

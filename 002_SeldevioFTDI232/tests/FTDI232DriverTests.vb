@@ -242,6 +242,15 @@ Public Class FTDI232DriverTests
         Assert.True(port.ReadString(text))
         Assert.Equal(New String(ChrW(0), 2), text)
 
+        Dim reader As New Thread(Sub()
+                                     Dim until As Date = Now.AddSeconds(1)
+                                     While Now < until
+                                         port.ReadBytes(New Byte(0) {})
+                                     End While
+                                 End Sub)
+        reader.Start()
+        Assert.True(reader.Join(5000))
+
         Assert.True(port.SetReadThread(False, 0))
         Assert.False(port.IsReadThreadRunning)
         Assert.False(port.SetReadThread(False, 0))
