@@ -749,10 +749,12 @@ namespace Calbevio.F5E
 		
 		/// <summary>
 		/// Which limit box is editable follows the display mode. mg/m³ unlocks H2OMax, dewpoint at
-		/// pressure unlocks DewMin, and atmospheric dewpoint unlocks DewMax.
+		/// pressure unlocks DewMin, and atmospheric dewpoint unlocks DewMax. Under a preset
+		/// standard every limit box stays locked.
 		/// </summary>
 		void UpdateValidLimits()
 		{
+			if (cbStandardLimits.SelectedIndex != 0) return;
 			if (rbShowH2OAsMGPERM3.Checked == true)
 			{
 				nudH2OMax.Enabled = true;
