@@ -450,13 +450,12 @@ Public Class FTDI232Driver
         Dim pinned As GCHandle = GCHandle.Alloc(byteArray, GCHandleType.Pinned)
         Try
             Dim devID As IntPtr = pinned.AddrOfPinnedObject()
-            If (devInfo = devInfo.DESCRIPTION) Then
-                ' The flag values 2 and 1 match FT_OPEN_BY_DESCRIPTION and
-                ' FT_OPEN_BY_SERIAL_NUMBER. Combined with FT_LIST_BY_INDEX, pvArg1 carries the
-                ' device index itself rather than an address.
-                status = FT_ListDevices(New IntPtr(CLng(devNum)), devID, 2UI Or FT_LIST_BY_INDEX)
-            ElseIf (devInfo = devInfo.SERIAL_NUMBER) Then
-                status = FT_ListDevices(New IntPtr(CLng(devNum)), devID, 1UI Or FT_LIST_BY_INDEX)
+            If (devInfo = DEVICE_INFO.DESCRIPTION) Then
+                ' Combined with FT_LIST_BY_INDEX, pvArg1 carries the device index itself rather
+                ' than an address.
+                status = FT_ListDevices(New IntPtr(devNum), devID, FT_OPEN_BY_DESCRIPTION Or FT_LIST_BY_INDEX)
+            ElseIf (devInfo = DEVICE_INFO.SERIAL_NUMBER) Then
+                status = FT_ListDevices(New IntPtr(devNum), devID, FT_OPEN_BY_SERIAL_NUMBER Or FT_LIST_BY_INDEX)
 
             End If
             ' convert byte array into ASCII string
@@ -498,9 +497,9 @@ Public Class FTDI232Driver
         Dim pinned As GCHandle = GCHandle.Alloc(byteArray, GCHandleType.Pinned)
         Try
             Dim devID As IntPtr = pinned.AddrOfPinnedObject()
-            If (devInfo = devInfo.DESCRIPTION) Then
+            If (devInfo = DEVICE_INFO.DESCRIPTION) Then
                 Me.lastError = FT_OpenEx(devID, FT_OPEN_BY_DESCRIPTION, devHandle)
-            ElseIf (devInfo = devInfo.SERIAL_NUMBER) Then
+            ElseIf (devInfo = DEVICE_INFO.SERIAL_NUMBER) Then
                 Me.lastError = FT_OpenEx(devID, FT_OPEN_BY_SERIAL_NUMBER, devHandle)
             End If
         Finally
