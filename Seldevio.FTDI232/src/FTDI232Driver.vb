@@ -388,13 +388,13 @@ Public Class FTDI232Driver
     ''' </summary>
     Public ReadOnly Property NumOutBytes() As UInteger
         Get
-            Dim tmp As UInteger
+            Dim inBytes As UInteger
             Dim outBytes As UInteger
             Dim evStatus As UInteger
 
             ' GetStatus's result is not checked here. IsError tells whether the count came from a
             ' successful call.
-            GetStatus(tmp, outBytes, evStatus)
+            GetStatus(inBytes, outBytes, evStatus)
             Return outBytes
         End Get
     End Property
@@ -459,12 +459,12 @@ Public Class FTDI232Driver
 
             End If
             ' convert byte array into ASCII string
-            Dim str As New System.Text.ASCIIEncoding()
-            devName = str.GetString(byteArray, 0, byteArray.Length())
+            Dim strEnc As New System.Text.ASCIIEncoding()
+            devName = strEnc.GetString(byteArray, 0, byteArray.Length())
 
             'remove the null character(s) used to terminate strings
             Dim nullPos As Integer = devName.IndexOf(My.Resources.NULL_CHAR, 0)
-            devName = str.GetString(byteArray, 0, nullPos)
+            devName = strEnc.GetString(byteArray, 0, nullPos)
             devName = devName.TrimEnd()
         Finally
             pinned.Free()
@@ -489,10 +489,10 @@ Public Class FTDI232Driver
             Throw New Exception(My.Resources.NO_ID)
         End If
 
-        Dim str As New System.Text.ASCIIEncoding()
+        Dim strEnc As New System.Text.ASCIIEncoding()
         ' FT_OpenEx reads a C string, so a null terminator is appended. Characters outside ASCII
         ' become "?" and then will not match a device string.
-        Dim byteArray As Byte() = str.GetBytes(devDetails & ControlChars.NullChar)
+        Dim byteArray As Byte() = strEnc.GetBytes(devDetails & ControlChars.NullChar)
 
         Dim pinned As GCHandle = GCHandle.Alloc(byteArray, GCHandleType.Pinned)
         Try
@@ -736,12 +736,12 @@ Public Class FTDI232Driver
     ''' </summary>
     ''' <returns>the number of bytes pending input</returns>
     Private Function GetNumInBytes() As UInteger
-        Dim tmp As UInteger
+        Dim inBytes As UInteger
         Dim outBytes As UInteger
         Dim evStatus As UInteger
 
-        GetStatus(tmp, outBytes, evStatus)
-        Return tmp
+        GetStatus(inBytes, outBytes, evStatus)
+        Return inBytes
     End Function
 
 
@@ -785,8 +785,8 @@ Public Class FTDI232Driver
         Dim numWritten As UInteger
         Dim pinned As GCHandle = GCHandle.Alloc(byteArray, GCHandleType.Pinned)
         Try
-            Dim devID As IntPtr = pinned.AddrOfPinnedObject()
-            lastError = FT_Write(devHandle, devID, Length, numWritten)
+            Dim pBytes As IntPtr = pinned.AddrOfPinnedObject()
+            lastError = FT_Write(devHandle, pBytes, Length, numWritten)
         Finally
             pinned.Free()
         End Try
