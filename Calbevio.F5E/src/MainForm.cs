@@ -35,7 +35,7 @@ namespace Calbevio.F5E
 
 			bool ok = false;
 			int v, v1, v2;
-			bool f = false;
+			bool configured = false;
 			Int32 standard = 0;
 			bool piezoOnNOTOK = false;
 			Int32 debounce = 0;
@@ -114,10 +114,10 @@ namespace Calbevio.F5E
 					SetInternalDefaults();
 
 
-					// A false result is reported as a timeout. A true result with f false means
-					// the device answered but holds no configuration.
+					// A false result is reported as a timeout. A true result with configured false
+					// means the device answered but holds no configuration.
 					ok = driver.ReadOnlineConfig(
-						ref f,
+						ref configured,
 						ref standard,
 						ref debounce,
 						ref dewpointShowAtPressure,
@@ -169,7 +169,7 @@ namespace Calbevio.F5E
 
 					if (ok)
 					{
-						if (f == false)
+						if (configured == false)
 						{
 							// An unconfigured device leaves every field on the form untouched.
 							MessageBox.Show("This F6100 has not yet been configured");
@@ -301,29 +301,29 @@ namespace Calbevio.F5E
 							}
 							else
 							{
-								decimal decimalPlaces = 0.0m;
+								decimal scale = 0.0m;
 								switch (socket1DecimalPlaces)
 								{
 										case 0:
-											decimalPlaces = 0.0m;
+											scale = 0.0m;
 											break;
 										case 1:
-											decimalPlaces = 10.0m;
+											scale = 10.0m;
 											break;
 										case 2:
-											decimalPlaces = 100.0m;
+											scale = 100.0m;
 											break;
 										case 3:
-											decimalPlaces = 1000.0m;
+											scale = 1000.0m;
 											break;
 								}
 								// Device values are integers scaled by 10^decimals, so 1234 with 2
 								// decimals shows as 12.34. The zero-decimals case is taken by the
 								// branch above, so the divisor here is 10, 100 or 1000.
-								nudReading1At20mA.Value = sensor1At20mA / decimalPlaces;
-								nudReading1At4mA.Value = sensor1At4mA / decimalPlaces;
-								nudSkt1UpperLimit.Value = socket1UpperLimit / decimalPlaces;
-								nudSkt1LowerLimit.Value = socket1LowerLimit / decimalPlaces;
+								nudReading1At20mA.Value = sensor1At20mA / scale;
+								nudReading1At4mA.Value = sensor1At4mA / scale;
+								nudSkt1UpperLimit.Value = socket1UpperLimit / scale;
+								nudSkt1LowerLimit.Value = socket1LowerLimit / scale;
 							}
 							
 							cbSkt1SoundBuzzer.Checked = socket1SoundBuzzer;
@@ -344,26 +344,26 @@ namespace Calbevio.F5E
 							}
 							else
 							{
-								decimal decimalPlaces = 0.0m;
+								decimal scale = 0.0m;
 								switch (socket2DecimalPlaces)
 								{
 										case 0:
-											decimalPlaces = 0.0m;
+											scale = 0.0m;
 											break;
 										case 1:
-											decimalPlaces = 10.0m;
+											scale = 10.0m;
 											break;
 										case 2:
-											decimalPlaces = 100.0m;
+											scale = 100.0m;
 											break;
 										case 3:
-											decimalPlaces = 1000.0m;
+											scale = 1000.0m;
 											break;
 								}
-								nudReading2At20mA.Value = sensor2At20mA / decimalPlaces;
-								nudReading2At4mA.Value = sensor2At4mA / decimalPlaces;
-								nudSkt2UpperLimit.Value = socket2UpperLimit / decimalPlaces;
-								nudSkt2LowerLimit.Value = socket2LowerLimit / decimalPlaces;
+								nudReading2At20mA.Value = sensor2At20mA / scale;
+								nudReading2At4mA.Value = sensor2At4mA / scale;
+								nudSkt2UpperLimit.Value = socket2UpperLimit / scale;
+								nudSkt2LowerLimit.Value = socket2LowerLimit / scale;
 							}
 							cbSkt2SoundBuzzer.Checked = socket2SoundBuzzer;
 							cbSkt2SoundAlarm.Checked = socket2SoundAlarm;
@@ -575,29 +575,29 @@ namespace Calbevio.F5E
 					}
 					else
 					{
-						Int32 decimalPlaces = 0;
+						Int32 scale = 0;
 						switch ((Int32)nudSkt1NumDecimals.Value)
 						{
 												case 0:
-													decimalPlaces = 0;
+													scale = 0;
 													break;
 												case 1:
-													decimalPlaces = 10;
+													scale = 10;
 													break;
 												case 2:
-													decimalPlaces = 100;
+													scale = 100;
 													break;
 												case 3:
-													decimalPlaces = 1000;
+													scale = 1000;
 													break;
 						}
 						// This is the inverse of the read path: 12.34 with 2 decimals is sent as
 						// 1234. The (Int32) cast truncates toward zero, which is exact while the
 						// box's DecimalPlaces matches the decimal count.
-						sensor1At20mA = (Int32)(nudReading1At20mA.Value * decimalPlaces);
-						sensor1At4mA = (Int32)(nudReading1At4mA.Value * decimalPlaces);
-						socket1UpperLimit = (Int32)(nudSkt1UpperLimit.Value * decimalPlaces);
-						socket1LowerLimit = (Int32)(nudSkt1LowerLimit.Value * decimalPlaces);
+						sensor1At20mA = (Int32)(nudReading1At20mA.Value * scale);
+						sensor1At4mA = (Int32)(nudReading1At4mA.Value * scale);
+						socket1UpperLimit = (Int32)(nudSkt1UpperLimit.Value * scale);
+						socket1LowerLimit = (Int32)(nudSkt1LowerLimit.Value * scale);
 					}
 					socket1SoundBuzzer = cbSkt1SoundBuzzer.Checked;
 					socket1SoundAlarm = cbSkt1SoundAlarm.Checked;
@@ -617,26 +617,26 @@ namespace Calbevio.F5E
 					}
 					else
 					{
-						Int32 decimalPlaces = 0;
+						Int32 scale = 0;
 						switch ((Int32)nudSkt2NumDecimals.Value)
 						{
 												case 0:
-													decimalPlaces = 0;
+													scale = 0;
 													break;
 												case 1:
-													decimalPlaces = 10;
+													scale = 10;
 													break;
 												case 2:
-													decimalPlaces = 100;
+													scale = 100;
 													break;
 												case 3:
-													decimalPlaces = 1000;
+													scale = 1000;
 													break;
 						}
-						sensor2At20mA = (Int32)(nudReading2At20mA.Value * decimalPlaces);
-						sensor2At4mA = (Int32)(nudReading2At4mA.Value * decimalPlaces);
-						socket2UpperLimit = (Int32)(nudSkt2UpperLimit.Value * decimalPlaces);
-						socket2LowerLimit = (Int32)(nudSkt2LowerLimit.Value * decimalPlaces);
+						sensor2At20mA = (Int32)(nudReading2At20mA.Value * scale);
+						sensor2At4mA = (Int32)(nudReading2At4mA.Value * scale);
+						socket2UpperLimit = (Int32)(nudSkt2UpperLimit.Value * scale);
+						socket2LowerLimit = (Int32)(nudSkt2LowerLimit.Value * scale);
 					}
 					socket2SoundBuzzer = cbSkt2SoundBuzzer.Checked;
 					socket2SoundAlarm = cbSkt2SoundAlarm.Checked;
