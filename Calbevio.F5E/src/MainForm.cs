@@ -74,7 +74,7 @@ namespace Calbevio.F5E
 					// Display Firmware version
 					fwVer = driver.ReadFWVersion();
 					// The firmware version is an integer in hundredths: 120 is version 1.20.
-					ffwVer = (float) fwVer;
+					ffwVer = fwVer;
 					ffwVer = ffwVer / 100;
 					v1 = fwVer / 100;
 					v2 = fwVer % 100;
@@ -372,7 +372,7 @@ namespace Calbevio.F5E
 							// as 20.5. A value outside a box's Minimum/Maximum makes the Value
 							// setter throw ArgumentOutOfRangeException.
 							nudCOMax.Value = ((decimal)COMax / 10);
-							nudCO2Max.Value = (decimal)CO2Max;
+							nudCO2Max.Value = CO2Max;
 							nudO2Max.Value = ((decimal)O2Max / 10);
 							nudO2Min.Value = ((decimal)O2Min / 10);
 							nudH2OMax.Value = ((decimal)H2OMax / 10);
@@ -479,7 +479,7 @@ namespace Calbevio.F5E
 
 					// Read the Firmware version
 					fwVer = driver.ReadFWVersion();
-					ffwVer = (float)fwVer;
+					ffwVer = fwVer;
 					ffwVer = ffwVer / 100;
 					if (ffwVer > 1.03f)
 					{
@@ -498,7 +498,7 @@ namespace Calbevio.F5E
 					}
 
 					// Send the data
-					standard = (int)cbStandardLimits.SelectedIndex;
+					standard = cbStandardLimits.SelectedIndex;
 				
 					piezoOnNOTOK = cbSoundBuzzerIfMainsFails.Checked;
 					
