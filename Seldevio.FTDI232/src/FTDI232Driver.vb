@@ -572,7 +572,7 @@ Public Class FTDI232Driver
     ''' </summary>
     ''' <param name="baudRate">desired baud rate</param>
     ''' <returns>if setting the baud rate was successful</returns>
-    Public Function SetBaudRate(ByVal baudRate As Seldevio.FTDI232.FTDI232Driver.BAUD_RATE) As Boolean
+    Public Function SetBaudRate(ByVal baudRate As BAUD_RATE) As Boolean
         Me.lastError = FT_STATUS.FT_OTHER_ERROR ' prep for failure
         If Not Me.IsOpen() Then
             Throw New Exception(My.Resources.NO_PORT)
@@ -587,7 +587,7 @@ Public Class FTDI232Driver
     ''' </summary>
     ''' <param name="purgeType">determines to clear TX buffer, RX buffer or both</param>
     ''' <returns>if clearing the buffer(s) was successful</returns>
-    Public Function PurgeIO(ByVal purgeType As Seldevio.FTDI232.FTDI232Driver.PURGE) As Boolean
+    Public Function PurgeIO(ByVal purgeType As PURGE) As Boolean
         Me.lastError = FT_STATUS.FT_OTHER_ERROR ' prep for failure
 
 
